@@ -31,7 +31,7 @@ Public Class Form1
         ' For 100 digits this gives 6 elements. PrintOut shows elements 1 to 5, exactly 100
         ' digits. Every list entry is a multiple of 20.
         ArrayLength = CInt(Digit / 20 + 1)
-        TimerStart = CDec(Timer)
+        TimerStart = CDec(DateAndTime.Timer)
         Me.BackgroundWorker1.RunWorkerAsync()
     End Sub
 
@@ -107,7 +107,7 @@ Public Class Form1
                 pi(I - 1) = pi(I - 1) - 1
             End If
         Next I
-        TimerStop = CDec(Timer)
+        TimerStop = CDec(DateAndTime.Timer)
     End Sub
 
     Private Sub ItemCalc()
