@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Threading
-
 ' One form a test, shown as the program shows it. The tests stay in one class, so xunit runs
 ' them one after another on one UI thread.
 Public Class Form1Tests
