@@ -20,13 +20,16 @@ Public Class Form1
         Str = ComboBox1.Text
         Str = Replace(Str, "桁", "")
         ' The full-width zeros are converted by StrConv together with the other digits, so "１０万"
-        ' becomes "100000". Integer.Parse throws on any other text before a control is disabled.
+        ' becomes "100000". Any other text shows a message before a control is disabled.
         If InStr(Str, "万") > 0 Then Str = Replace(Str, "万", "００００")
         Str = StrConv(Str, VbStrConv.Narrow, 0)
-        Digit = Integer.Parse(Str)
+        If Not Integer.TryParse(Str, Digit) Then
+            MsgBox("桁数を数字で入力してください。")
+            Exit Sub
+        End If
         ComboBox1.Enabled = False
-        ' Only the Again menu item re-enables this. RunWorkerAsync throws while the worker is
-        ' busy.
+        ' Only the Again menu item re-enables this, and not while the worker is busy, as
+        ' RunWorkerAsync would throw.
         Me.btnStart.Enabled = False
         ' For 100 digits this gives 6 elements. PrintOut shows elements 1 to 5, exactly 100
         ' digits. Every list entry is a multiple of 20.
@@ -211,6 +214,7 @@ Public Class Form1
     End Sub
 
     Private Sub AgainAToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AgainAToolStripMenuItem.Click
+        If BackgroundWorker1.IsBusy Then Exit Sub
         txtPi.Text = Nothing
         btnStart.Enabled = True
         ComboBox1.Enabled = True

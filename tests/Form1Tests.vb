@@ -68,17 +68,42 @@ Public Class Form1Tests
         Assert.EndsWith(lastTen, Digits(text))
     End Sub
 
+    ' Clicks, and from a timer shows look the modal window that the click opens, then closes it.
+    Private Sub CloseWhatOpens(ByVal click As Action, ByVal look As Action(Of Form))
+        Dim closer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler closer.Tick, Sub()
+                                    Dim shown As Form = Application.OpenForms.Cast(Of Form)().Single(Function(w) w IsNot f)
+                                    look(shown)
+                                    shown.Close()
+                                End Sub
+        closer.Start()
+        Try
+            click()
+        Finally
+            closer.Stop()
+        End Try
+    End Sub
+
     <Fact>
-    Public Sub TextThatIsNoNumberThrowsAndLeavesTheControlsEnabled()
+    Public Sub TextThatIsNoNumberShowsAMessageAndLeavesTheControlsEnabled()
         f.ComboBox1.Text = "たくさん"
-        Assert.Throws(Of FormatException)(Sub() f.btnStart.PerformClick())
+        Dim modal As Boolean
+        CloseWhatOpens(AddressOf f.btnStart.PerformClick, Sub(w) modal = w.Modal)
+        Assert.True(modal)
         Assert.True(f.ComboBox1.Enabled)
         Assert.True(f.btnStart.Enabled)
     End Sub
 
     <Fact>
     Public Sub AgainClearsAndEnables()
+        f.ComboBox1.Text = "１万桁"
+        f.btnStart.PerformClick()
+        ' Not while the worker runs: Start stays off, so it can't be started a second time, and
+        ' Compute's click does nothing but wait for the 10000 digits.
+        f.AgainAToolStripMenuItem.PerformClick()
+        Assert.False(f.btnStart.Enabled)
         Compute("１００")
+        Assert.Contains("(小数点以下 10000 桁 ,", f.txtPi.Text)
         f.AgainAToolStripMenuItem.PerformClick()
         Assert.Equal("", f.txtPi.Text)
         Assert.True(f.ComboBox1.Enabled)
@@ -108,16 +133,11 @@ Public Class Form1Tests
     Public Sub ReferencesOpenAWindowWithTheDocument()
         Dim browser As Control = Nothing
         Dim modal As Boolean
-        Dim closer As New Windows.Forms.Timer With {.Interval = 200}
-        AddHandler closer.Tick, Sub()
-                                    Dim shown As Form = Application.OpenForms.Cast(Of Form)().Single(Function(w) w IsNot f)
-                                    browser = shown.Controls(0)
-                                    modal = shown.Modal
-                                    shown.Close()
-                                End Sub
-        closer.Start()
-        f.ReferenceRToolStripMenuItem.PerformClick()
-        closer.Stop()
+        CloseWhatOpens(AddressOf f.ReferenceRToolStripMenuItem.PerformClick,
+                       Sub(w)
+                           browser = w.Controls(0)
+                           modal = w.Modal
+                       End Sub)
         Assert.IsType(Of WebBrowser)(browser)
         Assert.True(modal)
         Assert.True(File.Exists(Path.Combine(Form1.GetAppPath(), "machin_j.pdf")))
