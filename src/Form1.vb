@@ -136,7 +136,6 @@ Public Class Form1
     End Sub
 
     Private Sub PrintOut()
-        Dim I As Integer                 'カウンター
         Dim pagecount As Integer         'ページカウンター
         Dim linecount As Integer         '行カウンター
         Dim MoldingPi As String          'pi配列を整形する為の変数
@@ -199,7 +198,7 @@ Public Class Form1
     End Sub
 
     Private Sub MyMemoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyMemoToolStripMenuItem.Click
-        Dim MM As System.Diagnostics.Process = Process.Start(GetAppPath() & "\MyMemo.txt")
+        Process.Start(GetAppPath() & "\MyMemo.txt")
     End Sub
 
     Private Sub ReferenceRToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReferenceRToolStripMenuItem.Click
