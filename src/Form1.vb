@@ -44,7 +44,7 @@ Public Class Form1
         ReDim pi(ArrayLength + 10)
         ReDim An(ArrayLength + 10)
         Dim I, J, K As Integer
-        Dim lngCrr As Decimal
+        Dim Carry As Decimal
         Dim A(ArrayLength + 10), B(ArrayLength + 10) As Decimal
         Cnst = 5
         Call ItemCalc()
@@ -102,9 +102,9 @@ Public Class Form1
         Next I
         ' Int also floors negatives, so each element ends in 0..n−1 and the carry reaches pi(0).
         For I = ArrayLength + 1 To 1 Step -1
-            lngCrr = Int(pi(I) / n)
-            pi(I - 1) = pi(I - 1) + lngCrr
-            pi(I) = pi(I) - lngCrr * n
+            Carry = Int(pi(I) / n)
+            pi(I - 1) = pi(I - 1) + Carry
+            pi(I) = pi(I) - Carry * n
             If pi(I) < 0 Then
                 pi(I) = pi(I) + n
                 pi(I - 1) = pi(I - 1) - 1
@@ -136,45 +136,45 @@ Public Class Form1
     End Sub
 
     Private Sub PrintOut()
-        Dim pagecount As Integer         'ページカウンター
-        Dim linecount As Integer         '行カウンター
+        Dim ElementNo As Integer         'pi配列の要素番号
+        Dim GroupCount As Integer        '表示した１０桁の組の数
         Dim MoldingPi As String          'pi配列を整形する為の変数
         Dim Fst As String                'MoldingPiの最初から１０桁を取り出し
         Dim Snd As String                'MoldingPiの１１桁め以降を取り出し
-        Dim strTime, strMinute, strSecond, strMilliSecond As Integer
-        Dim Sekoshu As Decimal
+        Dim Hours, Minutes, Seconds, Hundredths As Integer
+        Dim ElapsedSeconds As Decimal
         txtPi.SelectedText = " PI=" & Strings.Right(Str(pi(0)), 1) & "."
-        linecount = 0
-        For pagecount = 1 To ArrayLength - 1
-            MoldingPi = Strings.Right("0000000000000000000" & pi(pagecount), 20)           '桁数をそろえる
+        GroupCount = 0
+        For ElementNo = 1 To ArrayLength - 1
+            MoldingPi = Strings.Right("0000000000000000000" & pi(ElementNo), 20)           '桁数をそろえる
             Fst = Mid(MoldingPi, 1, 10)                                            '10進数で最初の１０桁目まで
             Snd = Mid(MoldingPi, 11)                                               '１１桁目以降
             ' A break every 5 groups of ten gives 50 digits per line, and every 100 groups a blank
             ' line after 1000 digits.
-            If linecount Mod 5 = 0 Then
+            If GroupCount Mod 5 = 0 Then
                 txtPi.SelectedText = vbCrLf
             End If
-            If linecount Mod 100 = 0 Then
+            If GroupCount Mod 100 = 0 Then
                 txtPi.SelectedText = vbCrLf
             End If
             txtPi.SelectedText = " " & Fst
-            linecount = linecount + 1
-            If linecount Mod 5 = 0 Then
+            GroupCount = GroupCount + 1
+            If GroupCount Mod 5 = 0 Then
                 txtPi.SelectedText = vbCrLf
             End If
-            If linecount Mod 100 = 0 Then
+            If GroupCount Mod 100 = 0 Then
                 txtPi.SelectedText = vbCrLf
             End If
             txtPi.SelectedText = " " & Snd
-            linecount = linecount + 1
+            GroupCount = GroupCount + 1
         Next
         ' This rounds to hundredths. For example, 3725.456 s shows as 1 h 2 m 5 s and 46.
-        Sekoshu = Int(100 * (TimerStop - TimerStart) + 0.5) / 100
-        strTime = CInt(Int(Sekoshu / 3600))
-        strMinute = CInt(Int((Sekoshu - 3600 * strTime) / 60))
-        strSecond = CInt(Int(Sekoshu - 3600 * strTime - 60 * strMinute))
-        strMilliSecond = CInt(100 * (Sekoshu - 3600 * strTime - 60 * strMinute - strSecond))
-        txtPi.SelectedText = vbCrLf & "  (小数点以下 " & (Digit) & " 桁 , 計算時間 " & (strTime) & " 時間 " & (strMinute) & " 分 " & (strSecond) & " 秒 " & (strMilliSecond) & ")"
+        ElapsedSeconds = Int(100 * (TimerStop - TimerStart) + 0.5) / 100
+        Hours = CInt(Int(ElapsedSeconds / 3600))
+        Minutes = CInt(Int((ElapsedSeconds - 3600 * Hours) / 60))
+        Seconds = CInt(Int(ElapsedSeconds - 3600 * Hours - 60 * Minutes))
+        Hundredths = CInt(100 * (ElapsedSeconds - 3600 * Hours - 60 * Minutes - Seconds))
+        txtPi.SelectedText = vbCrLf & "  (小数点以下 " & Digit & " 桁 , 計算時間 " & Hours & " 時間 " & Minutes & " 分 " & Seconds & " 秒 " & Hundredths & ")"
         Me.btnStart.Enabled = False
         Me.MenuStrip1.Focus()
     End Sub
