@@ -56,7 +56,7 @@ Public Class Form1
             For I = 1 To ArrayLength + 1
                 An(I) = An(I) * (2 * J - 3)
             Next I
-            Dvs = 25 * (2 * J - 1)
+            Dvs = Cnst * Cnst * (2 * J - 1)
             Call Calc()
             For I = 1 To ArrayLength + 1
                 If J Mod 2 = 0 Then
@@ -73,15 +73,15 @@ Public Class Form1
         ' negative and holds −arctan(1/239).
         K = 1
         For I = 1 To ArrayLength + 1
-            An(I) = Int(n * K / 239)
-            K = n * K - 239 * An(I)
+            An(I) = Int(n * K / Cnst)
+            K = n * K - Cnst * An(I)
             B(I) = -An(I)
         Next I
         For J = 2 To Item
             For I = 1 To ArrayLength + 1
                 An(I) = An(I) * (2 * J - 3)
             Next I
-            Dvs = 239 * 239
+            Dvs = Cnst * Cnst
             ' 239² and 2J−1 are divided in two passes because their product times n would leave
             ' Decimal's range. For a million digits J reaches about 210,000, so 57121·420,000 ≈
             ' 2.4e10, and 2.4e10·10^20 is beyond about 7.9e28.
